@@ -265,7 +265,7 @@ Public Class frmMain
             If msTargetDriveLetter = "\" Then
                 WorkingOnMappedDrive = True
                 msTargetDriveLetter = FirstAvailableDriveLetter.Substring(0, 1)
-                If MapDrive(msTargetDriveLetter & ":", txtTarget.Text, sNetworkUser, sNetworkPassword) = "True" Then
+                If MapDrive(msTargetDriveLetter & ":", txtTarget.Text, txtUserName.Text, txtPassword.Text) = "True" Then
                     mbDriveIsMapped = True
                 Else
                     Debug.Print("Failed to Map Network Resource")
@@ -437,7 +437,7 @@ Public Class frmMain
                 ' everything before it. "\\host\share\sub" maps "\\host\share", the parent of the
                 ' target, while DoTheCopy maps the full target path.
                 Dim sRootFolder As String = txtTarget.Text.Substring(0, InStrRev(txtTarget.Text, "\") - 1)
-                If MapDrive(msTargetDriveLetter & ":", sRootFolder, sNetworkUser, sNetworkPassword) = "True" Then
+                If MapDrive(msTargetDriveLetter & ":", sRootFolder, txtUserName.Text, txtPassword.Text) = "True" Then
                     mbDriveIsMapped = True
                 Else
                     goExitCode = ExitCode_Enum.FailedToMapNetworkResource
