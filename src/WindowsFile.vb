@@ -478,10 +478,11 @@ Module WindowsFile
         '  Read h/d space on selected drive.
         Dim l As Long = -1
         Try
-            ' Drive names take the form "C:\", so sLetter must be a bare letter. The method
+            ' Drive names take the form "C:\" on Windows, so sLetter is a bare letter there; where
+            ' drives are mount points, such as "/", sLetter is the root itself. The method
             ' returns -1 when no drive matches and 0 on an exception.
             For i As Integer = 0 To My.Computer.FileSystem.Drives.Count - 1
-                If My.Computer.FileSystem.Drives(i).Name.ToUpper = (sLetter.ToUpper & ":\") Then
+                If My.Computer.FileSystem.Drives(i).Name.ToUpper = (sLetter.ToUpper & ":\") Or My.Computer.FileSystem.Drives(i).Name = sLetter Then
                     l = My.Computer.FileSystem.Drives(i).TotalFreeSpace
                 End If
             Next

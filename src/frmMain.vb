@@ -550,9 +550,9 @@ Public Class frmMain
         Catch ex As Exception
 
         Finally
-            ' The process exit code is taken from goExitCode at close, replacing any value written
-            ' to Environment.ExitCode before.
-            Environment.ExitCode = goExitCode
+            ' goExitCode is handed on at close unless all is well, so a code that DoTheCopy wrote
+            ' to Environment.ExitCode stays.
+            If goExitCode <> ExitCode_Enum.AllIsWell Then Environment.ExitCode = goExitCode
         End Try
     End Sub
 
