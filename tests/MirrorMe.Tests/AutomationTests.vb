@@ -19,13 +19,15 @@ Public Class AutomationTests
         Assert.Equal("a", IO.File.ReadAllText(sBase & sCopy))
     End Sub
 
-    <Fact>
-    Public Sub NetworkTargetThatCannotBeMappedEndsWithExitCodeSix()
+    <Theory>
+    <InlineData("W")>
+    <InlineData("X")>
+    Public Sub NetworkTargetThatCannotBeMappedEndsWithExitCodeSix(sMethod As String)
         Dim sBase As String = NewFolder()
         MakeFile(sBase & "/src/a.txt", "a")
         Dim sLog As String = Nothing
 
-        Dim iExitCode As Integer = RunMirrorMe({Typed(sBase & "/src"), "\\host\share\target", "W"}, sLog)
+        Dim iExitCode As Integer = RunMirrorMe({Typed(sBase & "/src"), "\\host\share\target", sMethod}, sLog)
 
         Assert.Equal(6, iExitCode)
         Assert.Contains("Failed to Map Network Resource", sLog)

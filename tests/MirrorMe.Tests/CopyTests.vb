@@ -8,13 +8,13 @@ Public Class CopyTests
     Public Sub WindowsCopyCopiesMissingFilesWithTheirTimeAndDeletesStrayOnes()
         ' Mono hands the shell's stand-in only the first entry of a list: one file each way.
         Dim sBase As String = NewFolder()
-        MakeFile(sBase & "/src/sub/new.txt", "new")
-        MakeFile(sBase & "/dst/stray.txt", "stray")
+        MakeFile(sBase & "/src/sub/new.txt", "new file")
+        MakeFile(sBase & "/dst/stray.txt", "x")
         Dim oForm As frmMain = OpenMainForm(sBase & "/src", sBase & "/dst")
         Try
             oForm.cmdWindowsCopy.PerformClick()
 
-            Assert.Equal("new", IO.File.ReadAllText(sBase & "/dst/sub/new.txt"))
+            Assert.Equal("new file", IO.File.ReadAllText(sBase & "/dst/sub/new.txt"))
             Assert.Equal(#1/2/2020 3:04:05 AM#, IO.File.GetLastWriteTime(sBase & "/dst/sub/new.txt"))
             Assert.False(IO.File.Exists(sBase & "/dst/stray.txt"))
             Assert.Equal("Skip", Actions(oForm.lstSource)("\sub\new.txt"))
