@@ -18,12 +18,13 @@ Module General
 
 #Region "Log"
 
-    Public sLogFile As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData, Environment.SpecialFolderOption.Create) & "\MirrorMe.log"
+    Public sLogFile As String = Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData) & "\MirrorMe.log"
 
     Public Sub WriteToLog(ByVal sMessage As String)
         'Purpose:   Appends one time-stamped line to the log file.
         'Assumes:   Logging never throws.
         Try
+            System.IO.Directory.CreateDirectory(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData))
             System.IO.File.AppendAllText(sLogFile, Format(Now, "yyyy-MM-dd HH:mm:ss") & " " & sMessage & vbCrLf)
         Catch ex As Exception
             Debug.Print(ex.Message)

@@ -68,11 +68,11 @@ Friend Module TestSupport
 
     ''' <summary>
     ''' Runs MirrorMe.exe with the arguments and waits for it to close by itself. Its log goes to
-    ''' a folder of its own, returned in sLog. Mono splits the command line as a shell does, so
-    ''' each argument is put in single quotes to keep its "\".
+    ''' a folder of its own that is not made yet, returned in sLog. Mono splits the command line
+    ''' as a shell does, so each argument is put in single quotes to keep its "\".
     ''' </summary>
     Function RunMirrorMe(sArguments() As String, ByRef sLog As String) As Integer
-        Dim sData As String = NewFolder()
+        Dim sData As String = IO.Path.Combine(NewFolder(), "data")
         Dim sExe As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "MirrorMe.exe")
         Dim oStart As New ProcessStartInfo("mono", String.Join(" ", sArguments.Prepend(sExe).Select(Function(s) "'" & s & "'")))
         oStart.UseShellExecute = False
