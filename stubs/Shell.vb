@@ -8,8 +8,9 @@ Module ShellStandIn
     Public Function Shell(ByVal PathName As String, Optional ByVal Style As AppWinStyle = AppWinStyle.MinimizedFocus, Optional ByVal Wait As Boolean = False, Optional ByVal Timeout As Integer = -1) As Integer
         'Returns:   0 when it waited and the work finished in time, else the ID of the process it runs in.
         Dim sWords As List(Of String) = SplitCommandLine(PathName)
-        If sWords.Count = 2 AndAlso sWords(0).ToLower = "notepad" Then
-            Dim oNotepad As Form = NotepadWindow(LocalPath(sWords(1)))
+        If sWords.Count > 1 AndAlso sWords(0).ToLower = "notepad" Then
+            ' As Notepad does, the rest of the command line names the file.
+            Dim oNotepad As Form = NotepadWindow(LocalPath(PathName.Trim.Substring(8).Trim.Trim(""""c)))
             If Wait Then
                 oNotepad.ShowDialog()
                 Return 0
