@@ -19,16 +19,16 @@ Module WindowsFile
 
     ''' <summary>
     ''' The structure is passed ByRef so that fAnyOperationsAborted is filled back in after the
-    ''' call.
+    ''' call. The handles are pointer-sized, as in a 64-bit process.
     ''' </summary>
     Structure SHFILEOPSTRUCT
-        Dim hwnd As Integer
+        Dim hwnd As IntPtr
         Dim wFunc As Integer
         Dim pFrom As String
         Dim pTo As String
         Dim fFlags As Short
         Dim fAnyOperationsAborted As Boolean
-        Dim hNameMaps As Integer
+        Dim hNameMaps As IntPtr
         Dim lpszProgressTitle As String
     End Structure
 
@@ -130,7 +130,7 @@ Module WindowsFile
             Dim shFileOp As SHFILEOPSTRUCT
 
             ' The form's handle becomes the owner of any progress or error dialog the shell shows.
-            shFileOp.hwnd = MyForm.Handle.ToInt32()
+            shFileOp.hwnd = MyForm.Handle
             shFileOp.wFunc = FO_Func.FO_DELETE
             ' The shell reads pFrom as a list of paths that ends in an empty entry, so two nulls
             ' are appended to close the list after this single path.
@@ -169,7 +169,7 @@ Module WindowsFile
             Dim iResults As Integer
             Dim shFileOp As SHFILEOPSTRUCT
 
-            shFileOp.hwnd = MyForm.Handle.ToInt32()
+            shFileOp.hwnd = MyForm.Handle
             shFileOp.wFunc = FO_Func.FO_COPY
             shFileOp.pFrom = source & vbNullChar & vbNullChar
             shFileOp.pTo = destination & vbNullChar & vbNullChar
@@ -209,7 +209,7 @@ Module WindowsFile
         Dim iResults As Integer
         Dim shFileOp As SHFILEOPSTRUCT
         Try
-            shFileOp.hwnd = MyForm.Handle.ToInt32()
+            shFileOp.hwnd = MyForm.Handle
             shFileOp.wFunc = FO_Func.FO_COPY
             shFileOp.pFrom = source & vbNullChar & vbNullChar
             shFileOp.pTo = destination & vbNullChar & vbNullChar

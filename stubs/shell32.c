@@ -17,15 +17,16 @@
 #define FO_DELETE 3
 #define FOF_MULTIDESTFILES 0x1
 
-/* Laid out as WindowsFile's SHFILEOPSTRUCT marshals it: the Boolean is a 4-byte BOOL. */
+/* Laid out as shell32's SHFILEOPSTRUCTA in a 64-bit process: pointer-sized handles, natural
+ * alignment, a 2-byte fFlags and a 4-byte BOOL. */
 typedef struct {
-    int hwnd;
-    int wFunc;
+    void *hwnd;
+    unsigned int wFunc;
     const char *pFrom;
     const char *pTo;
-    short fFlags;
+    unsigned short fFlags;
     int fAnyOperationsAborted;
-    int hNameMaps;
+    void *hNameMappings;
     const char *lpszProgressTitle;
 } SHFILEOPSTRUCT;
 
@@ -146,7 +147,6 @@ int SHFileOperationA(SHFILEOPSTRUCT *op)
     if (err) {
         /* Stopped partway when some entries were done before the failure. */
         op->fAnyOperationsAborted = done > 0;
-        errno = err;
     }
     return err;
 }
