@@ -143,7 +143,7 @@ Module WindowsFile
             bOK = True
             If iResults <> 0 Then
                 bOK = False
-                sResult = CStr(Err.LastDllError)
+                sResult = CStr(iResults)
             Else
                 If shFileOp.fAnyOperationsAborted <> 0 Then
                     bOK = False
@@ -181,7 +181,7 @@ Module WindowsFile
             bOK = True
             If iResults <> 0 Then
                 bOK = False
-                sResult = CStr(Err.LastDllError)
+                sResult = CStr(iResults)
             Else
                 If shFileOp.fAnyOperationsAborted <> 0 Then
                     bOK = False
@@ -232,7 +232,7 @@ Module WindowsFile
             bOK = True
             If iResults <> 0 Then
                 bOK = False
-                sResult = CStr(Err.LastDllError)
+                sResult = CStr(iResults)
             Else
                 If shFileOp.fAnyOperationsAborted <> 0 Then
                     bOK = False
