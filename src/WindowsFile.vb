@@ -500,10 +500,11 @@ Module WindowsFile
         Try
             Dim sNewPath As String = ""
             ' Existing quotes are removed first, and the path is quoted only when it holds a
-            ' space. For example, C:\Data stays bare and C:\My Data becomes "C:\My Data". An
-            ' exception, such as one from Nothing, yields "".
+            ' space or a character that cmd reads as more than a name, such as "&". For example,
+            ' C:\Data stays bare and C:\My Data becomes "C:\My Data". An exception, such as one
+            ' from Nothing, yields "".
             sNewPath = sPath.ToString.Replace("""", "")
-            If sNewPath.ToString.Contains(" ") Then
+            If sNewPath.ToString.IndexOfAny(" &|<>^(),;=".ToCharArray) >= 0 Then
                 sNewPath = """" & sNewPath & """"
             End If
             Return sNewPath

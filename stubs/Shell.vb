@@ -51,8 +51,9 @@ Module ShellStandIn
     End Function
 
     Private Sub RunBatchLines(ByVal sLines() As String)
-        'Purpose:   Runs del, rd and xcopy.exe lines; as with cmd, a failing line does not stop the rest.
-        For Each sLine As String In sLines
+        'Purpose:   Runs del, rd and xcopy.exe lines; as with cmd, a failing line does not stop the rest,
+        '           and an "&" outside double quotes ends one command and starts another.
+        For Each sLine As String In sLines.SelectMany(Function(s) Text.RegularExpressions.Regex.Split(s, "&(?=(?:[^""]*""[^""]*"")*[^""]*$)"))
             Try
                 Dim sWords As List(Of String) = SplitCommandLine(sLine)
                 If sWords.Count = 0 Then Continue For

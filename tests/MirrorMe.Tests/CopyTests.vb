@@ -27,20 +27,21 @@ Public Class CopyTests
     <Fact>
     Public Sub XCopyCopiesTheTreeWithHiddenFilesIntoTargetUnderTheSourceName()
         Dim sBase As String = NewFolder()
-        MakeFile(sBase & "/src/a.txt", "a")
-        MakeFile(sBase & "/src/sub/b.txt", "bb")
-        MakeFile(sBase & "/src/.hidden", "h")
-        IO.Directory.CreateDirectory(sBase & "/src/empty")
-        Dim oForm As frmMain = OpenMainForm(sBase & "/src", sBase & "/dst")
+        ' The "&" in the source's name is no command separator in the batch that runs xcopy.
+        MakeFile(sBase & "/R&D/a.txt", "a")
+        MakeFile(sBase & "/R&D/sub/b.txt", "bb")
+        MakeFile(sBase & "/R&D/.hidden", "h")
+        IO.Directory.CreateDirectory(sBase & "/R&D/empty")
+        Dim oForm As frmMain = OpenMainForm(sBase & "/R&D", sBase & "/dst")
         Dim lLog As Long = LogLength()
         Try
             oForm.RadioUseXCopy.PerformClick()
             oForm.cmdXCopy.PerformClick()
 
-            Assert.Equal("bb", IO.File.ReadAllText(sBase & "/dst/src/sub/b.txt"))
-            Assert.Equal(#1/2/2020 3:04:05 AM#, IO.File.GetLastWriteTime(sBase & "/dst/src/sub/b.txt"))
-            Assert.True(IO.File.Exists(sBase & "/dst/src/.hidden"))
-            Assert.True(IO.Directory.Exists(sBase & "/dst/src/empty"))
+            Assert.Equal("bb", IO.File.ReadAllText(sBase & "/dst/R&D/sub/b.txt"))
+            Assert.Equal(#1/2/2020 3:04:05 AM#, IO.File.GetLastWriteTime(sBase & "/dst/R&D/sub/b.txt"))
+            Assert.True(IO.File.Exists(sBase & "/dst/R&D/.hidden"))
+            Assert.True(IO.Directory.Exists(sBase & "/dst/R&D/empty"))
             Assert.DoesNotContain("Failed", LogSince(lLog))
             Assert.Equal(0, Environment.ExitCode)
         Finally
