@@ -448,19 +448,16 @@ Public Class frmMain
             lTargetFreeSize = WindowsFile.FreeSpaceOnHD(msTargetDriveLetter)
             'if requested, clear the target folder
             If chkClearTarget.Checked Then
-                ' Clearing works on the parent of the target, not the target itself. For
-                ' "D:\Mirror\Daily" the parent is "D:\Mirror". For "D:\Mirror" the cut gives "D:",
-                ' which is three characters or fewer, so the first three characters "D:\" (the
-                ' drive root) are used instead.
-                Dim sRootFolder As String = txtTarget.Text.Substring(0, InStrRev(txtTarget.Text, "\") - 1)
+                ' Clearing works on the target itself, as with X-Copy. A target of three
+                ' characters, such as the drive root "D:\", is taken as it is.
+                Dim sRootFolder As String = txtTarget.Text
                 If sRootFolder.Length > 3 Then
 
                 Else
                     sRootFolder = txtTarget.Text.Substring(0, 3)
                 End If
                 If WindowsFile.DeleteEverythingInFolder(sRootFolder, Me) Then
-                    ' The target is created again after clearing, because clearing its parent also
-                    ' removes the target folder.
+                    ' The target is created when it was missing; clearing leaves the folder itself.
                     Dim dirInfo2 = Directory.CreateDirectory(txtTarget.Text)
                     If dirInfo2.Exists = True Then
                     End If

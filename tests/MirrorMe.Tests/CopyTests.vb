@@ -72,13 +72,16 @@ Public Class CopyTests
     Public Sub ClearTargetFirstEmptiesTheTargetBeforeEitherCopy()
         Dim sBase As String = NewFolder()
         MakeFile(sBase & "/src/a.txt", "a")
-        ' Windows Copy clears the target's parent folder and makes the target again.
-        MakeFile(sBase & "/out/dst/old/stale.txt", "stale")
+        ' Windows Copy clears the target itself, a subfolder with "&" in its name too, and leaves
+        ' what stands beside it.
+        MakeFile(sBase & "/out/dst/R&D/stale.txt", "stale")
+        MakeFile(sBase & "/out/keep.txt", "kept")
         Dim oForm As frmMain = OpenMainForm(sBase & "/src", sBase & "/out/dst")
         Try
             oForm.chkClearTarget.Checked = True
             oForm.cmdWindowsCopy.PerformClick()
             Assert.Equal({"a.txt"}, IO.Directory.GetFileSystemEntries(sBase & "/out/dst").Select(AddressOf IO.Path.GetFileName).ToArray)
+            Assert.Equal("kept", IO.File.ReadAllText(sBase & "/out/keep.txt"))
 
             ' X-Copy clears the target itself, so what it held no longer counts against the copy.
             MakeFile(sBase & "/out/dst/src/stale.txt", "stale")
