@@ -72,7 +72,7 @@ Public Class frmMain
                             Else
                                 'failed on this one, so we can drop out
                                 ScanFilesToCopy = False
-                                Exit For
+                                Exit Function
                             End If
                         Next
                         'Now do the target list
@@ -86,12 +86,16 @@ Public Class frmMain
                                         Else
                                             'failed on this one, so we can drop out
                                             ScanFilesToCopy = False
-                                            Exit For
+                                            Exit Function
                                         End If
                                     Next
+                                Else
+                                    Exit Function
                                 End If
                             End With
                         End If
+                    Else
+                        Exit Function
                     End If
                 End With
             End If
@@ -120,9 +124,12 @@ Public Class frmMain
                             Exit For
                         End If
                     Next
+                Else
+                    FolderToList = False
                 End If
             Next
         Catch ex As Exception
+            FolderToList = False
             WriteToLog2(msModuleName, "FolderToList", ex.Message, Erl)
         End Try
     End Function
@@ -514,6 +521,9 @@ Public Class frmMain
                         End If
                     End If
                 End If
+            Else
+                ' A scan that could not list every file copies and deletes nothing.
+                goExitCode = ExitCode_Enum.CopyFailed
             End If
         Catch ex As Exception
             WriteToLog2(msModuleName, "cmdWindowsCopy_Click", ex.Message, Erl)

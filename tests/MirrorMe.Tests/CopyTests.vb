@@ -25,6 +25,23 @@ Public Class CopyTests
     End Sub
 
     <Fact>
+    Public Sub WindowsCopyStopsWhenTheSourceIsNotListedWhole()
+        ' A "\" after the source's name leaves its own files out of the list.
+        Dim sBase As String = NewFolder()
+        MakeFile(sBase & "/src/a.txt", "a")
+        MakeFile(sBase & "/dst/sub/b.txt", "b")
+        Dim oForm As frmMain = OpenMainForm(sBase & "/src/", sBase & "/dst")
+        Try
+            oForm.cmdWindowsCopy.PerformClick()
+
+            Assert.Equal(ExitCode_Enum.CopyFailed, goExitCode)
+            Assert.True(IO.File.Exists(sBase & "/dst/sub/b.txt"))
+        Finally
+            CloseMainForm(oForm)
+        End Try
+    End Sub
+
+    <Fact>
     Public Sub XCopyCopiesTheTreeWithHiddenFilesIntoTargetUnderTheSourceName()
         Dim sBase As String = NewFolder()
         ' The "&" in the source's name is no command separator in the batch that runs xcopy.
