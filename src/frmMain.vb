@@ -527,6 +527,12 @@ Public Class frmMain
             End If
         Catch ex As Exception
             WriteToLog2(msModuleName, "cmdWindowsCopy_Click", ex.Message, Erl)
+        Finally
+            ' The drive mapped for a network target is released after each run.
+            If mbDriveIsMapped Then
+                UnMapMyDrive(False)
+                mbDriveIsMapped = False
+            End If
         End Try
     End Sub
     Private Function TotalFileSize(ByRef MyList As ListView, WhatToCalculate As SizeToGet_enum) As Long
