@@ -487,7 +487,12 @@ Public Class frmMain
                         ' A list of three characters or fewer, including the empty list, skips the
                         ' delete call.
                         If sDeleteList.Length > 3 Then
-                            WindowsFile.DeleteMyFiles(sDeleteList, Me, sCopyErrorMessages)
+                            If WindowsFile.DeleteMyFiles(sDeleteList, Me, sCopyErrorMessages) Then
+                            Else
+                                goExitCode = ExitCode_Enum.CopyFailed
+                                WriteToLog("Failed to delete using Windows Copy: " & sCopyErrorMessages)
+                                Exit Sub
+                            End If
                         End If
                     End If
                     'now start copying files
