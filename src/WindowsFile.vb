@@ -261,6 +261,7 @@ Module WindowsFile
             ' With AsBatchFile True the command runs through a batch file and always waits, so the
             ' size check below sees the finished copy.
             lProcessesResult = RunMyProcess(Environment.ExpandEnvironmentVariables("%windir%\system32") & "\xcopy.exe", sParams, True, True)
+            oResult = lProcessesResult
 
             'Verify
             ' check destination regardless of what the RunMyProcess returns .... just compare size and counts
@@ -413,10 +414,11 @@ Module WindowsFile
                 myProcessInfo.Arguments = sParameters
                 myProcessInfo.WindowStyle = ProcessWindowStyle.Normal
                 Dim myProcess As System.Diagnostics.Process = System.Diagnostics.Process.Start(myProcessInfo)
+                ' The exit code can only be read once the process has ended.
                 If bWait Then
                     myProcess.WaitForExit()
+                    vResult = myProcess.ExitCode.ToString
                 End If
-                vResult = myProcess.ExitCode.ToString
             End If
 
         Catch ex As Exception
