@@ -547,12 +547,11 @@ Public Class frmMain
                 Select Case WhatToCalculate
                     Case SizeToGet_enum.ToCopy
                         If MyItem.SubItems(ListColumns_enum.Action).Text = "Copy" Then
-                            ' Column 1 is FileSize.
-                            TotalFileSize += MakeZeroIfNull(MyItem.SubItems(1).Text, 0)
+                            TotalFileSize += MakeZeroIfNull(MyItem.SubItems(ListColumns_enum.FileSize).Text, 0)
                         End If
                     Case SizeToGet_enum.ToDelete
                         If MyItem.SubItems(ListColumns_enum.Action).Text = "Delete" Then
-                            TotalFileSize += MakeZeroIfNull(MyItem.SubItems(1).Text, 0)
+                            TotalFileSize += MakeZeroIfNull(MyItem.SubItems(ListColumns_enum.FileSize).Text, 0)
                         End If
                 End Select
             Next
