@@ -216,13 +216,13 @@ Module WindowsFile
             ' When both options are False the flags stay 0, so the shell shows its normal
             ' confirmations.
             If AllowUndo = True And NoConfirm = True Then
-                shFileOp.fFlags = &H50
+                shFileOp.fFlags = FO_Func.FOF_ALLOWUNDO Or FO_Func.FOF_NOCONFIRMATION
 
             ElseIf AllowUndo = True And NoConfirm = False Then
-                shFileOp.fFlags = &H40
+                shFileOp.fFlags = FO_Func.FOF_ALLOWUNDO
 
             ElseIf AllowUndo = False And NoConfirm = True Then
-                shFileOp.fFlags = &H10
+                shFileOp.fFlags = FO_Func.FOF_NOCONFIRMATION
 
             Else
             End If
