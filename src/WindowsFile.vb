@@ -254,14 +254,12 @@ Module WindowsFile
 
         Dim bOK As Boolean = False
         Dim sParams As String
-        Dim lProcessesResult As Object
         Try
 
             sParams = " " & WindowsFile.DoubleQuoteMyPath(sSource) & " " & WindowsFile.DoubleQuoteMyPath(sDestination) & " " & sParameters
             ' With AsBatchFile True the command runs through a batch file and always waits, so the
             ' size check below sees the finished copy.
-            lProcessesResult = RunMyProcess(Environment.ExpandEnvironmentVariables("%windir%\system32") & "\xcopy.exe", sParams, True, True)
-            oResult = lProcessesResult
+            oResult = RunMyProcess(Environment.ExpandEnvironmentVariables("%windir%\system32") & "\xcopy.exe", sParams, True, True)
 
             'Verify
             ' check destination regardless of what the RunMyProcess returns .... just compare size and counts
@@ -478,17 +476,17 @@ Module WindowsFile
 
     Public Function FreeSpaceOnHD(Optional sLetter As String = "C") As Long
         '  Read h/d space on selected drive.
-        Dim l As Long = -1
+        Dim lFreeSpace As Long = -1
         Try
             ' Drive names take the form "C:\" on Windows, so sLetter is a bare letter there; where
             ' drives are mount points, such as "/", sLetter is the root itself. The method
             ' returns -1 when no drive matches and 0 on an exception.
             For i As Integer = 0 To My.Computer.FileSystem.Drives.Count - 1
                 If My.Computer.FileSystem.Drives(i).Name.ToUpper = (sLetter.ToUpper & ":\") Or My.Computer.FileSystem.Drives(i).Name = sLetter Then
-                    l = My.Computer.FileSystem.Drives(i).TotalFreeSpace
+                    lFreeSpace = My.Computer.FileSystem.Drives(i).TotalFreeSpace
                 End If
             Next
-            Return CType(l, Long)  'Return free space in bytes
+            Return lFreeSpace  'Return free space in bytes
 
         Catch ex As Exception
             Debug.Print(ex.Message)
@@ -506,7 +504,7 @@ Module WindowsFile
             ' C:\Data stays bare and C:\My Data becomes "C:\My Data". An exception, such as one
             ' from Nothing, yields "".
             sNewPath = sPath.ToString.Replace("""", "")
-            If sNewPath.ToString.IndexOfAny(" &|<>^(),;=".ToCharArray) >= 0 Then
+            If sNewPath.IndexOfAny(" &|<>^(),;=".ToCharArray) >= 0 Then
                 sNewPath = """" & sNewPath & """"
             End If
             Return sNewPath
