@@ -276,7 +276,7 @@ Public Class frmMain
                     mbDriveIsMapped = True
                 Else
                     Debug.Print("Failed to Map Network Resource")
-                    Environment.ExitCode = 6
+                    Environment.ExitCode = ExitCode_Enum.FailedToMapNetworkResource
                     WriteToLog("Failed to Map Network Resource")
                     Exit Sub
                 End If
@@ -292,7 +292,7 @@ Public Class frmMain
                 ' differ.
                 If lTargetFreeSize < lFileSize Then
                     Debug.Print("Not Enough Space on Target")
-                    Environment.ExitCode = 2
+                    Environment.ExitCode = ExitCode_Enum.NotEnoughSpaceOnTarget
                     WriteToLog("Not Enough Space on Target")
                     Exit Sub
                 End If
@@ -305,7 +305,7 @@ Public Class frmMain
                     mbDriveIsMapped = False
                 Else
                     Debug.Print("Failed to Unmap " & msTargetDriveLetter & " Drive")
-                    Environment.ExitCode = 7
+                    Environment.ExitCode = ExitCode_Enum.FailedToUnMapDrive
                     WriteToLog("Failed to Unmap " & msTargetDriveLetter & " Drive")
                 End If
             End If
@@ -409,7 +409,7 @@ Public Class frmMain
                 Debug.Print("Successful")
             Else
                 Debug.Print("Failed")
-                Environment.ExitCode = 5
+                Environment.ExitCode = ExitCode_Enum.CopyFailed
                 WriteToLog("Failed to Copy using X-Copy")
             End If
         Catch ex As Exception
