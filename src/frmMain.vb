@@ -591,24 +591,24 @@ Public Class frmMain
             ' X-Copy chosen for any value other than "W", since the two radio buttons exclude each
             ' other.
             RadioUseXCopy.Checked = True
-            RadioUseWindowsCopy.Checked = My.Application.CommandLineArgs(2).ToString.ToUpper = "W"
-            txtSource.Text = My.Application.CommandLineArgs(0).ToString
-            txtTarget.Text = My.Application.CommandLineArgs(1).ToString
+            RadioUseWindowsCopy.Checked = My.Application.CommandLineArgs(2).ToUpper = "W"
+            txtSource.Text = My.Application.CommandLineArgs(0)
+            txtTarget.Text = My.Application.CommandLineArgs(1)
             ' User and password are read only when both are given. "None" leaves the matching box
             ' empty.
             If My.Application.CommandLineArgs.Count >= 5 Then
-                sNetworkUser = My.Application.CommandLineArgs(3).ToString
+                sNetworkUser = My.Application.CommandLineArgs(3)
                 If sNetworkUser.Trim = "None" Then
                 Else
                     txtUserName.Text = sNetworkUser
                 End If
-                sNetworkPassword = My.Application.CommandLineArgs(4).ToString
+                sNetworkPassword = My.Application.CommandLineArgs(4)
                 If sNetworkPassword.Trim = "None" Then
                 Else
                     txtPassword.Text = DecryptMyPassword(sNetworkPassword)
                 End If
                 If My.Application.CommandLineArgs.Count >= 6 Then
-                    chkClearTarget.Checked = My.Application.CommandLineArgs(5).ToString.ToUpper = "C"
+                    chkClearTarget.Checked = My.Application.CommandLineArgs(5).ToUpper = "C"
                 End If
             End If
             ' With a 1000 ms interval and iSeconds at 6, the copy starts about six seconds after
