@@ -465,9 +465,7 @@ Public Class frmMain
                 End If
                 If WindowsFile.DeleteEverythingInFolder(sRootFolder, Me) Then
                     ' The target is created when it was missing; clearing leaves the folder itself.
-                    Dim dirInfo2 = Directory.CreateDirectory(txtTarget.Text)
-                    If dirInfo2.Exists = True Then
-                    End If
+                    Directory.CreateDirectory(txtTarget.Text)
                 Else
                     WriteToLog("Failed to Clear " & txtTarget.Text)
                     Debug.Print("Failed")
