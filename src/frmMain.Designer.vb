@@ -45,7 +45,7 @@ Partial Class frmMain
         Me.chkCreateTarget = New System.Windows.Forms.CheckBox()
         Me.GroupBoxWindows = New System.Windows.Forms.GroupBox()
         Me.cmdAnalyze = New System.Windows.Forms.Button()
-        Me.Button1 = New System.Windows.Forms.Button()
+        Me.cmdScan = New System.Windows.Forms.Button()
         Me.cmdWindowsCopy = New System.Windows.Forms.Button()
         Me.chkNoConfirm = New System.Windows.Forms.CheckBox()
         Me.chkAllowUndo = New System.Windows.Forms.CheckBox()
@@ -281,7 +281,7 @@ Partial Class frmMain
         'GroupBoxWindows
         '
         Me.GroupBoxWindows.Controls.Add(Me.cmdAnalyze)
-        Me.GroupBoxWindows.Controls.Add(Me.Button1)
+        Me.GroupBoxWindows.Controls.Add(Me.cmdScan)
         Me.GroupBoxWindows.Controls.Add(Me.cmdWindowsCopy)
         Me.GroupBoxWindows.Controls.Add(Me.chkNoConfirm)
         Me.GroupBoxWindows.Controls.Add(Me.chkAllowUndo)
@@ -301,14 +301,14 @@ Partial Class frmMain
         Me.cmdAnalyze.Text = "Analyze"
         Me.cmdAnalyze.UseVisualStyleBackColor = True
         '
-        'Button1
+        'cmdScan
         '
-        Me.Button1.Location = New System.Drawing.Point(230, 36)
-        Me.Button1.Name = "Button1"
-        Me.Button1.Size = New System.Drawing.Size(75, 23)
-        Me.Button1.TabIndex = 3
-        Me.Button1.Text = "Scan"
-        Me.Button1.UseVisualStyleBackColor = True
+        Me.cmdScan.Location = New System.Drawing.Point(230, 36)
+        Me.cmdScan.Name = "cmdScan"
+        Me.cmdScan.Size = New System.Drawing.Size(75, 23)
+        Me.cmdScan.TabIndex = 3
+        Me.cmdScan.Text = "Scan"
+        Me.cmdScan.UseVisualStyleBackColor = True
         '
         'cmdWindowsCopy
         '
@@ -593,7 +593,7 @@ Partial Class frmMain
     Friend WithEvents lstTarget As System.Windows.Forms.ListView
     Friend WithEvents Label5 As System.Windows.Forms.Label
     Friend WithEvents Label6 As System.Windows.Forms.Label
-    Friend WithEvents Button1 As System.Windows.Forms.Button
+    Friend WithEvents cmdScan As System.Windows.Forms.Button
     Friend WithEvents rclstSource As System.Windows.Forms.ContextMenuStrip
     Friend WithEvents MarkAsCopyToolStripMenuItem As System.Windows.Forms.ToolStripMenuItem
     Friend WithEvents lblListCountSource As System.Windows.Forms.Label

@@ -651,7 +651,7 @@ Public Class frmMain
         EnableTheRightGroup()
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles Button1.Click
+    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles cmdScan.Click
         ScanFilesToCopy()
     End Sub
 

@@ -27,7 +27,7 @@ Public Class MainFormTests
         MakeFile(sBase & "/dst/c.txt", "c")
         Dim oForm As frmMain = OpenMainForm(sBase & "/src", sBase & "/dst")
         Try
-            oForm.Button1.PerformClick()
+            oForm.cmdScan.PerformClick()
 
             Assert.Equal({"\sub\deeper\b.txt", "\a.txt"}, Actions(oForm.lstSource).Keys.ToArray)
             Assert.Equal({"\c.txt"}, Actions(oForm.lstTarget).Keys.ToArray)
@@ -47,7 +47,7 @@ Public Class MainFormTests
         MakeFile(sBase & "/dst/old.txt", "old")
         Dim oForm As frmMain = OpenMainForm(sBase & "/src", sBase & "/dst")
         Try
-            oForm.Button1.PerformClick()
+            oForm.cmdScan.PerformClick()
             oForm.cmdAnalyze.PerformClick()
 
             Dim oSource As Dictionary(Of String, String) = Actions(oForm.lstSource)
@@ -74,7 +74,7 @@ Public Class MainFormTests
         MakeFile(sBase & "/dst/two/place.txt", "1")
         Dim oForm As frmMain = OpenMainForm(sBase & "/src", sBase & "/dst")
         Try
-            oForm.Button1.PerformClick()
+            oForm.cmdScan.PerformClick()
             oForm.cmdAnalyze.PerformClick()
 
             Dim oSource As Dictionary(Of String, String) = Actions(oForm.lstSource)
@@ -95,7 +95,7 @@ Public Class MainFormTests
         MakeFile(sBase & "/src/b.txt", "b")
         Dim oForm As frmMain = OpenMainForm(sBase & "/src", sBase & "/dst")
         Try
-            oForm.Button1.PerformClick()
+            oForm.cmdScan.PerformClick()
             oForm.MarkAllAsCopyToolStripMenuItem.PerformClick()
             Assert.Equal({"Copy", "Copy"}, Actions(oForm.lstSource).Values.ToArray)
 
