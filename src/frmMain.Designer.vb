@@ -31,7 +31,7 @@ Partial Class frmMain
         Me.cmdSource = New System.Windows.Forms.Button()
         Me.cmdTarget = New System.Windows.Forms.Button()
         Me.GroupFolders = New System.Windows.Forms.GroupBox()
-        Me.Label4 = New System.Windows.Forms.Label()
+        Me.lblPassword = New System.Windows.Forms.Label()
         Me.txtPassword = New System.Windows.Forms.TextBox()
         Me.Label3 = New System.Windows.Forms.Label()
         Me.txtUserName = New System.Windows.Forms.TextBox()
@@ -132,7 +132,7 @@ Partial Class frmMain
         '
         'GroupFolders
         '
-        Me.GroupFolders.Controls.Add(Me.Label4)
+        Me.GroupFolders.Controls.Add(Me.lblPassword)
         Me.GroupFolders.Controls.Add(Me.txtPassword)
         Me.GroupFolders.Controls.Add(Me.Label3)
         Me.GroupFolders.Controls.Add(Me.txtUserName)
@@ -149,14 +149,14 @@ Partial Class frmMain
         Me.GroupFolders.TabStop = False
         Me.GroupFolders.Text = "Folders"
         '
-        'Label4
+        'lblPassword
         '
-        Me.Label4.AutoSize = True
-        Me.Label4.Location = New System.Drawing.Point(85, 106)
-        Me.Label4.Name = "Label4"
-        Me.Label4.Size = New System.Drawing.Size(53, 13)
-        Me.Label4.TabIndex = 6
-        Me.Label4.Text = "Password"
+        Me.lblPassword.AutoSize = True
+        Me.lblPassword.Location = New System.Drawing.Point(85, 106)
+        Me.lblPassword.Name = "lblPassword"
+        Me.lblPassword.Size = New System.Drawing.Size(53, 13)
+        Me.lblPassword.TabIndex = 6
+        Me.lblPassword.Text = "Password"
         '
         'txtPassword
         '
@@ -585,7 +585,7 @@ Partial Class frmMain
     Friend WithEvents cmdViewLog As System.Windows.Forms.Button
     Friend WithEvents GroupBox3 As System.Windows.Forms.GroupBox
     Friend WithEvents chkClearTarget As System.Windows.Forms.CheckBox
-    Friend WithEvents Label4 As System.Windows.Forms.Label
+    Friend WithEvents lblPassword As System.Windows.Forms.Label
     Friend WithEvents txtPassword As System.Windows.Forms.TextBox
     Friend WithEvents Label3 As System.Windows.Forms.Label
     Friend WithEvents txtUserName As System.Windows.Forms.TextBox

@@ -630,7 +630,7 @@ Public Class frmMain
         End Try
     End Sub
 
-    Private Sub Label4_DoubleClick(sender As Object, e As EventArgs) Handles Label4.DoubleClick
+    Private Sub lblPassword_DoubleClick(sender As Object, e As EventArgs) Handles lblPassword.DoubleClick
         ' Double-clicking the label switches password masking on and off.
         If txtPassword.PasswordChar = Nothing Then
             txtPassword.PasswordChar = "*"c
@@ -651,7 +651,7 @@ Public Class frmMain
         EnableTheRightGroup()
     End Sub
 
-    Private Sub Button1_Click(sender As Object, e As EventArgs) Handles cmdScan.Click
+    Private Sub cmdScan_Click(sender As Object, e As EventArgs) Handles cmdScan.Click
         ScanFilesToCopy()
     End Sub
 

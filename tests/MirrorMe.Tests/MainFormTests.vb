@@ -132,7 +132,7 @@ Public Class MainFormTests
     <Fact>
     Public Sub DoubleClickOnPasswordLabelTogglesTheMask()
         Dim oForm As frmMain = OpenMainForm()
-        Dim DoubleClick = Sub() GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oForm.Label4, {EventArgs.Empty})
+        Dim DoubleClick = Sub() GetType(Control).GetMethod("OnDoubleClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(oForm.lblPassword, {EventArgs.Empty})
         Try
             Assert.Equal("*"c, oForm.txtPassword.PasswordChar)
             DoubleClick()
